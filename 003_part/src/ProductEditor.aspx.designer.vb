@@ -3,7 +3,7 @@ Partial Public Class admin_ProductEditor
     '''<summary>
     '''ScriptManager1 control.
     '''</summary>
-    Protected WithEvents ScriptManager1 As Global.Microsoft.Web.UI.ScriptManager
+    Protected WithEvents ScriptManager1 As Global.System.Web.UI.ScriptManager
 
     '''<summary>
     '''Template1 control.
@@ -28,7 +28,7 @@ Partial Public Class admin_ProductEditor
     '''<summary>
     '''UpdateProgress1 control.
     '''</summary>
-    Protected WithEvents UpdateProgress1 As Global.Microsoft.Web.UI.UpdateProgress
+    Protected WithEvents UpdateProgress1 As Global.System.Web.UI.UpdateProgress
 
     '''<summary>
     '''Add_txt_ProductName control.
@@ -113,7 +113,7 @@ Partial Public Class admin_ProductEditor
     '''<summary>
     '''UpdatePanel1 control.
     '''</summary>
-    Protected WithEvents UpdatePanel1 As Global.Microsoft.Web.UI.UpdatePanel
+    Protected WithEvents UpdatePanel1 As Global.System.Web.UI.UpdatePanel
 
     '''<summary>
     '''tem_content control.

@@ -89,7 +89,7 @@ Namespace ASP
             builder.DisplayFullFolderUrl = False
             builder.DisplayHeadingOverThumbnails = False
             builder.FolderColumns = 3
-            builder.FolderDisplay = Global.PelneVex.Web.UI.WebControls.FolderSection.None
+            builder.FolderDisplay = Global.PelneVex.Web.UI.WebControls.FolderSection.Hide
             builder.FolderHorizontalAlign = HorizontalAlign.Center
             builder.FolderListPosition = Global.PelneVex.Web.UI.WebControls.FolderListPosition.Right
             builder.FolderListWidth = New Unit(15.0R, UnitType.Pixel)

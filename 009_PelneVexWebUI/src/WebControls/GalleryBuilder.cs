@@ -205,9 +205,9 @@ namespace PelneVex.Web.UI.WebControls {
 					this.Controls.Add(new LiteralControl("<table cellpadding='0' cellspacing='0' border='0' width='100%'>"));
 
 					// RENDER FOLDERS FIRST?
-					if (this.FolderListPosition == FolderListPosition.Above || this.FolderListPosition == FolderListPosition.Bottom) {
+					if (this.FolderListPosition == FolderListPosition.Top || this.FolderListPosition == FolderListPosition.Bottom) {
 
-						if (this.FolderListPosition == FolderListPosition.Above) {
+						if (this.FolderListPosition == FolderListPosition.Top) {
 							this.Controls.Add(new LiteralControl("<tr>"));
 							this.Controls.Add(new LiteralControl("<td valign='top' align='" + this.FolderHorizontalAlign.ToString() + "' width='100%'>"));
 
