@@ -23,8 +23,10 @@ Partial Class install_Default
     Protected Sub Wizard1_FinishButtonClick(sender As Object, e As System.Web.UI.WebControls.WizardNavigationEventArgs) Handles Wizard1.FinishButtonClick
         If AdminPass1.Text = AdminPass2.Text Then
             DoInstall()
-            HyperLink1.NavigateUrl = "http://" + HttpContext.Current.Request.Url.Host.ToString + "/admin"
+            DoConfig()
+            HyperLink1.NavigateUrl = "http://" + HttpContext.Current.Request.Url.Authority.ToString + "/admin"
         Else
+            e.Cancel = True
             Wizard1.ActiveStepIndex = 2
             Label1.Visible = False
         End If

@@ -166,8 +166,8 @@ Partial Class admin_UserManager
         Dim db As New DBFunc()
 
         If Not Edit_List_Username.SelectedValue = "00empty" Then
-            Edit_Text_Password.Text = db.GetDBField("username", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
-            Edit_Text_Password2.Text = db.GetDBField("username", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
+            Edit_Text_Password.Text = db.GetDBField("password", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
+            Edit_Text_Password2.Text = db.GetDBField("password", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
             Edit_Text_Name.Text = db.GetDBField("Name", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
             Edit_Text_Address.Text = db.GetDBField("Address", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
             Edit_Text_Telephone.Text = db.GetDBField("telephone", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)

@@ -1,5 +1,5 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="index.aspx.vb"
-    Inherits="index" title="Sign Up" %>
+<%@ Page Language="C#" AutoEventWireup="false"
+    Inherits="index, SignUp" title="Sign Up" %>
 <%@ Register Assembly="obout_TwoColorsMenu" Namespace="OboutInc.TwoColorsMenu"
     TagPrefix="obout_TwoColorsMenu" %>
 <%@ Register assembly="Jalmera.Net.Template" namespace="Jalmera.Net" tagprefix="cc1" %>
@@ -16,7 +16,7 @@
 <asp:Label ID="AdText" runat="server"></asp:Label>
 </asp:Panel>
     
-<cc1:Template ID="Template1" debug="true" runat="server" path="Not_Set">
+<cc1:Template ID="Template1" runat="server" path="Not_Set">
 </cc1:Template>
 
 <asp:Panel ID="tem_content" runat="server" CssClass="TemPanel">

@@ -286,14 +286,14 @@ namespace PelneVex.Web.UI.WebControls {
 					break;
 
 				case GalleryDisplayMode.SinglePhoto:
-					// IsPlainFileName keeps the name to a single segment, so CurrentPath + "\\" +
-					// name stays inside the current folder. Without an HttpContext, as in the
+					// IsPlainFileName keeps the name to a single segment, so CurrentPath, a separator and the
+					// name stay inside the current folder. Without an HttpContext, as in the
 					// designer, no file is opened and a fixed 100 x 75 size is used.
 					if ((this.PhotoFileName != "" && IsPlainFileName(this.PhotoFileName)) || Context == null) {
 						System.Drawing.Image bitmapSize = null;
 
 						if (Context != null)
-							bitmapSize = System.Drawing.Image.FromFile(this.CurrentPath + "\\" + this.PhotoFileName);
+							bitmapSize = System.Drawing.Image.FromFile(this.CurrentPath + Path.DirectorySeparatorChar + this.PhotoFileName);
 
 						int maxWidth, maxHeight;
 						float imageAspect;
@@ -2264,9 +2264,9 @@ namespace PelneVex.Web.UI.WebControls {
 
 							// An existing thumbnail is reused as it is, so a replaced photo keeps
 							// its old thumbnail until ForceThumbnailRecreation is set.
-							if (this.ForceThumbnailRecreation || !File.Exists(folderPath + "\\" + thumbnailPath)) {
+							if (this.ForceThumbnailRecreation || !File.Exists(folderPath + Path.DirectorySeparatorChar + thumbnailPath)) {
 								// Need to create a thumbnail
-								System.Drawing.Image photoImage = System.Drawing.Image.FromFile(folderPath + "\\" + file.Name);
+								System.Drawing.Image photoImage = System.Drawing.Image.FromFile(folderPath + Path.DirectorySeparatorChar + file.Name);
 
 								// The photo is drawn at its full size onto a 32 bpp bitmap;
 								// scaling happens only in GetThumbnailImage.
@@ -2299,7 +2299,7 @@ namespace PelneVex.Web.UI.WebControls {
 								photoImage.Dispose();
 
 								// Save the thumbnail to the new location
-								plottedImage.Save(folderPath + "\\" + thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg);
+								plottedImage.Save(folderPath + Path.DirectorySeparatorChar + thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg);
 							}
 
 							returnImages.Add(iFile);
@@ -2517,7 +2517,7 @@ namespace PelneVex.Web.UI.WebControls {
 				this.CurrentThumbnailPage = 1;
 
 				// Push the selected folder
-				this.CurrentPath = this.CurrentPath + "\\" + e.CommandName;
+				this.CurrentPath = this.CurrentPath + Path.DirectorySeparatorChar + e.CommandName;
 				this.CurrentUrl = this.CurrentUrl + "/" + e.CommandName;
 				this.GetFolders();
 				this.GetPhotos();
