@@ -5,7 +5,7 @@ Imports System.Web
 ''' Answers the pages' search boxes: lists, as links, the visible and unlocked pages of the
 ''' language whose title or content holds the text q.
 ''' </summary>
-Partial Class search
+Partial Public Class search
     Inherits System.Web.UI.Page
 
     Protected WithEvents Template1 As Global.Jalmera.Net.Template

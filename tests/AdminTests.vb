@@ -1,0 +1,2 @@
+Public Class AdminTests
+End Class

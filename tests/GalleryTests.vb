@@ -1,0 +1,4 @@
+Public Class GalleryTests
+End Class
+Public Class DesignTimeTests
+End Class
