@@ -42,6 +42,10 @@ http {
     server {
         listen 127.0.0.1:$SITE_PORT;
         root $OUT/site;
+        absolute_redirect off;
+        # Mono's own redirect of a folder to its Default.aspx loses the port.
+        location = /admin { return 301 /admin/; }
+        location = /install { return 301 /install/; }
         location / {
             fastcgi_pass 127.0.0.1:$FCGI_PORT;
             include /etc/nginx/fastcgi_params;

@@ -23,7 +23,7 @@ Public Class Browser
     Public Function Post(ByVal values As Dictionary(Of String, String), Optional ByVal button As String = Nothing) As String
         Dim fields As Dictionary(Of String, String) = FormFields()
         For Each pair In values
-            fields(pair.Key) = pair.Value
+            If pair.Value Is Nothing Then fields.Remove(pair.Key) Else fields(pair.Key) = pair.Value
         Next
         If button IsNot Nothing Then fields(button) = "x"
         Dim body As String = String.Join("&", fields.Select(Function(f) HttpUtility.UrlEncode(f.Key) & "=" & HttpUtility.UrlEncode(f.Value)))

@@ -201,9 +201,12 @@ Public Class Template
                 If TypeName(Me.Parent.FindControl(_template_prefix & "_" & matches.Item(i).Groups(1).Value)) = "Panel" Then
                     Dim p As Panel = Me.Parent.FindControl(_template_prefix & "_" & matches.Item(i).Groups(1).Value)
                     ' The panel is hidden and its children are written in place of the tag. The
-                    ' default text after the tag is dropped.
-                    p.Visible = False
-                    RenderPlanel(_template_prefix & "_" & matches.Item(i).Groups(1).Value, output)
+                    ' default text after the tag is dropped, and a panel that the page hid writes
+                    ' nothing.
+                    If p.Visible Then
+                        p.Visible = False
+                        RenderPlanel(_template_prefix & "_" & matches.Item(i).Groups(1).Value, output)
+                    End If
                 ElseIf Right(matches.Item(i).Value, 2) <> "/>" Then
                     output.Write(_html_template.Substring(matches.Item(i).Index + matches.Item(i).Length, length - (matches.Item(i).Index + matches.Item(i).Length)))
                 End If
