@@ -87,6 +87,3 @@ Public Class GalleryTests
     End Sub
 
 End Class
-
-Public Class DesignTimeTests
-End Class
