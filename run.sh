@@ -22,6 +22,7 @@ free_port() {
 start() {
     mkdir -p "$RUN/tmp" "$OUT/data"
     trap stop EXIT
+    trap "exit 130" INT TERM
     SQLSTUB_PORT=$SQL_PORT SQLSTUB_DATA=$OUT/data dotnet "$OUT/sqlserver/SqlServerStandIn.dll" > "$RUN/sqlserver.log" 2>&1 &
     echo $! > "$RUN/pids"
     python3 -u -m smtpd -n -c DebuggingServer "127.0.0.1:$SMTP_PORT" > "$RUN/mail.log" 2>&1 &

@@ -114,7 +114,6 @@ Public Class AdminTests
         Check.Contains("value=""pw"" name=""Edit_Text_Password""", Admin.Html)
         Admin.Click("Edit_Button_Submit", "Edit_Chk_Active", Nothing)
         Check.Contains("User update successfull", Admin.Html)
-        Site.SignIn(New Browser, "/login.aspx", "clerk", "pw")
         Dim refused As New Browser
         Site.SignIn(refused, "/login.aspx", "clerk", "pw")
         Check.Contains("Login1$Password", refused.Html)

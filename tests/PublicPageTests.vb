@@ -16,6 +16,7 @@ Public Class PublicPageTests
         Check.Lacks("Block three", b.Html)
         Check.Contains(">Site Map</a>", b.Html)
         Check.Contains(">English</a>", b.Html)
+        Check.Contains(">Login</a>", b.Html)
     End Sub
 
     <Fact>
@@ -37,6 +38,7 @@ Public Class PublicPageTests
         Site.SignIn(b, "/login.aspx", Site.AdminName, Site.AdminPassword)
         b.Get("/Default.aspx?page=members")
         Check.Contains("Members text", b.Html)
+        Check.Contains(">Logout</a>", b.Html)
     End Sub
 
     <Fact>

@@ -200,12 +200,13 @@ Public Class Template
                 ' name must be exactly Panel.
                 If TypeName(Me.Parent.FindControl(_template_prefix & "_" & matches.Item(i).Groups(1).Value)) = "Panel" Then
                     Dim p As Panel = Me.Parent.FindControl(_template_prefix & "_" & matches.Item(i).Groups(1).Value)
-                    ' The panel is hidden and its children are written in place of the tag. The
-                    ' default text after the tag is dropped, and a panel that the page hid writes
-                    ' nothing.
+                    ' The panel's children are written in place of the tag, then the panel is
+                    ' hidden (children such as LoginStatus check that they are visible while they
+                    ' render). The default text after the tag is dropped, and a panel that the page
+                    ' hid writes nothing.
                     If p.Visible Then
-                        p.Visible = False
                         RenderPlanel(_template_prefix & "_" & matches.Item(i).Groups(1).Value, output)
+                        p.Visible = False
                     End If
                 ElseIf Right(matches.Item(i).Value, 2) <> "/>" Then
                     output.Write(_html_template.Substring(matches.Item(i).Index + matches.Item(i).Length, length - (matches.Item(i).Index + matches.Item(i).Length)))
