@@ -54,6 +54,11 @@ Public Class GalleryTests
         b.Post(Browser.Pairs({"GalleryBuilder1$ctl00.x", "1", "GalleryBuilder1$ctl00.y", "1"}))
         Check.Contains("id=""GalleryBuilder1_imgPhoto"" src=""images/gallery/holiday/" & first & """", b.Html)
         Check.Contains(">Return to thumbnails</a>", b.Html)
+        Dim fullSize As String = Regex.Match(b.Html, "<a href='([^']*)' target='_" & first & "'").Groups(1).Value
+        Check.IsTrue(fullSize <> "" AndAlso Not fullSize.Contains("~/"), "the photo's full-size link: " & fullSize)
+        Dim photo As New Browser
+        photo.Get(New Uri(New Uri(b.Url), fullSize).PathAndQuery)
+        Check.IsTrue(photo.Status = 200, "the full-size photo answered " & photo.Status)
         b.PostBack("GalleryBuilder1$lnkNext")
         Check.Lacks("src=""images/gallery/holiday/" & first & """", b.Html)
         Check.Contains(">Previous</a>", b.Html)

@@ -423,7 +423,7 @@ namespace PelneVex.Web.UI.WebControls {
 						this.Controls.Add(new LiteralControl("<table cellpadding='0' cellspacing='0' border='0'><tr><td align='" + this.NavLinksAlign.ToString() + "'>"));
 
 						if (this.FullScreenOnPhotoClick)
-							this.Controls.Add(new LiteralControl("<a href='" + this.imgPhoto.ImageUrl + "' target='_" + this.PhotoFileName + "' border='0' alt=''>"));
+							this.Controls.Add(new LiteralControl("<a href='" + this.ResolveClientUrl(this.imgPhoto.ImageUrl) + "' target='_" + this.PhotoFileName + "' border='0' alt=''>"));
 						this.Controls.Add(this.imgPhoto);
 
 						if (this.FullScreenOnPhotoClick)
