@@ -19,6 +19,7 @@ Public Class AccountTests
         b.Get("/signup.aspx")
         b.Click("Button2", "Username", "newbie", "Pass1", "pw1", "Pass2", "pw1", "FullName", "New Bie", "Email", "newbie@example.com")
         Check.Contains("User was added Successfully", b.Html)
+        Check.Lacks("pw1", Site.Sql("SELECT [password] FROM TR_UserList WHERE [username] = 'newbie'").ToString())
         b.Click("Button2", "Username", "newbie", "Pass1", "pw2", "Pass2", "pw2", "Email", "other@example.com")
         Check.Contains("signup halted", b.Html)
         b.Click("Button2", "Username", "second", "Pass1", "pw1", "Pass2", "pw2", "Email", "second@example.com")

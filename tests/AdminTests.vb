@@ -104,6 +104,7 @@ Public Class AdminTests
         Dim user() As String = {"Add_Text_Username", "clerk", "Add_Text_Password", "pw", "Add_Text_Password2", "pw", "Add_Text_Email", "clerk@example.com"}
         Admin.Click("btn_AddUser", user)
         Check.Contains("User clerk was added sucessfully", Admin.Html)
+        Check.Lacks("pw", Site.Sql("SELECT [password] FROM TR_UserList WHERE [username] = 'clerk'").ToString())
         Admin.Click("btn_AddUser", user)
         Check.Contains("username/email already exists", Admin.Html)
         Dim clerk As New Browser
@@ -111,9 +112,12 @@ Public Class AdminTests
         Check.Lacks("Login1$Password", clerk.Html)
         Admin.PostBack("LinkButton2")
         Admin.PostBack("Edit_List_Username", "Edit_List_Username", Admin.OptionValue("Edit_List_Username", "clerk"))
-        Check.Contains("value=""pw"" name=""Edit_Text_Password""", Admin.Html)
-        Admin.Click("Edit_Button_Submit", "Edit_Chk_Active", Nothing)
+        Admin.Click("Edit_Button_Submit", "Edit_Text_Company", "Shop")
         Check.Contains("User update successfull", Admin.Html)
+        Dim unchanged As New Browser
+        Site.SignIn(unchanged, "/login.aspx", "clerk", "pw")
+        Check.Lacks("Login1$Password", unchanged.Html)
+        Admin.Click("Edit_Button_Submit", "Edit_Chk_Active", Nothing)
         Dim refused As New Browser
         Site.SignIn(refused, "/login.aspx", "clerk", "pw")
         Check.Contains("Login1$Password", refused.Html)

@@ -40,7 +40,7 @@ Partial Class install_Default
         Dim mSQLsaString As String
         mReader.Close()
 
-        mSQLsaString = mSQLString.Replace("ADMIN_PASSWORD_PLACEHOLDER", AdminPass1.Text.Replace("'", "''"))
+        mSQLsaString = mSQLString.Replace("ADMIN_PASSWORD_PLACEHOLDER", New DBFunc().HashPassword(AdminPass1.Text))
         Dim mSQLstring2 As String = mSQLsaString.Replace("GO", ";")
         mSQLstring2 = mSQLstring2.Replace("Jane Sample", Admin_Name.Text.Replace("'", "''"))
 

@@ -94,7 +94,7 @@ Partial Class admin_UserManager
             Using dbconn As New SqlConnection(db.GetConnectionString)
                 Using cmd As New SqlCommand(insertsql, dbconn)
                     cmd.Parameters.AddWithValue("@username", Add_Text_Username.Text)
-                    cmd.Parameters.AddWithValue("@password", Add_Text_Password.Text)
+                    cmd.Parameters.AddWithValue("@password", db.HashPassword(Add_Text_Password.Text))
                     cmd.Parameters.AddWithValue("@name", Add_Text_Name.Text)
                     cmd.Parameters.AddWithValue("@address", Add_Text_Address.Text)
                     cmd.Parameters.AddWithValue("@telephone", Add_Text_Telephone.Text)
@@ -142,7 +142,8 @@ Partial Class admin_UserManager
         If Edit_Text_Password.Text = Edit_Text_Password2.Text Then
             Using dbconn As New SqlConnection(db.GetConnectionString)
                 Using cmd As New SqlCommand(sql, dbconn)
-                    cmd.Parameters.AddWithValue("@password", Edit_Text_Password.Text)
+                    ' Left empty, the password stays as it is.
+                    cmd.Parameters.AddWithValue("@password", If(Edit_Text_Password.Text = "", db.GetDBField("password", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue), db.HashPassword(Edit_Text_Password.Text)))
                     cmd.Parameters.AddWithValue("@name", Edit_Text_Name.Text)
                     cmd.Parameters.AddWithValue("@address", Edit_Text_Address.Text)
                     cmd.Parameters.AddWithValue("@telephone", Edit_Text_Telephone.Text)
@@ -166,8 +167,9 @@ Partial Class admin_UserManager
         Dim db As New DBFunc()
 
         If Not Edit_List_Username.SelectedValue = "00empty" Then
-            Edit_Text_Password.Text = db.GetDBField("password", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
-            Edit_Text_Password2.Text = db.GetDBField("password", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
+            ' Only the password's hash is stored: the boxes start empty, for a new password.
+            Edit_Text_Password.Text = ""
+            Edit_Text_Password2.Text = ""
             Edit_Text_Name.Text = db.GetDBField("Name", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
             Edit_Text_Address.Text = db.GetDBField("Address", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)
             Edit_Text_Telephone.Text = db.GetDBField("telephone", "TR_Userlist", "keyfield", Edit_List_Username.SelectedValue)

@@ -310,7 +310,7 @@ Partial Public Class index
                 Login_Conn = New SqlClient.SqlConnection(u_db.GetConnectionString)
                 Dim addCmd As New SqlCommand(strQueryAdd, Login_Conn)
                 addCmd.Parameters.AddWithValue("@username", Username.Text)
-                addCmd.Parameters.AddWithValue("@password", Pass1.Text)
+                addCmd.Parameters.AddWithValue("@password", u_db.HashPassword(Pass1.Text))
                 addCmd.Parameters.AddWithValue("@name", FullName.Text)
                 addCmd.Parameters.AddWithValue("@address", Address.Text)
                 addCmd.Parameters.AddWithValue("@telephone", Tel.Text)

@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Security.Cryptography
 Imports System.Web
 
 ''' <summary>
@@ -40,15 +41,37 @@ Public Class DBFunc
     End Function
 
     ''' <summary>
-    ''' True for an active user with this password; the user's status and name then go into the
-    ''' session, where the admin pages look for status "admin".
+    ''' True for an active user whose stored hash this password gives; the user's status and name
+    ''' then go into the session, where the admin pages look for status "admin".
     ''' </summary>
     Public Function ValidateUser(ByVal table As String, ByVal username As String, ByVal password As String) As Boolean
-        Dim status As String = GetValue("SELECT [status] FROM " & Bracket(table) & " WHERE ([username] = @p0 AND [password] = @p1 AND [active] = '1')", username, password)
+        Dim stored As String = GetValue("SELECT [password] FROM " & Bracket(table) & " WHERE ([username] = @p0 AND [active] = '1')", username)
+        Dim status As String = GetValue("SELECT [status] FROM " & Bracket(table) & " WHERE ([username] = @p0 AND [password] = @p1 AND [active] = '1')", username, HashPassword(password, stored))
         If status = "" Then Return False
         HttpContext.Current.Session("status") = status
         HttpContext.Current.Session("username") = username
         Return True
+    End Function
+
+    ''' <summary>
+    ''' A password as the user table keeps it: a 16-byte salt and the PBKDF2 (SHA-256) hash of the
+    ''' password with that salt, in hex. The salt is new unless a stored value gives its own, so the
+    ''' password of a stored value hashes to that value again.
+    ''' </summary>
+    Public Function HashPassword(ByVal password As String, Optional ByVal stored As String = "") As String
+        Dim salt(15) As Byte
+        If stored = "" Then
+            Using random As RandomNumberGenerator = RandomNumberGenerator.Create()
+                random.GetBytes(salt)
+            End Using
+        Else
+            For i As Integer = 0 To 15
+                salt(i) = Convert.ToByte(stored.Substring(i * 2, 2), 16)
+            Next
+        End If
+        Using kdf As New Rfc2898DeriveBytes(password, salt, 10000, HashAlgorithmName.SHA256)
+            Return BitConverter.ToString(salt).Replace("-", "") & BitConverter.ToString(kdf.GetBytes(32)).Replace("-", "")
+        End Using
     End Function
 
     ''' <summary>

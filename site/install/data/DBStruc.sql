@@ -54,7 +54,7 @@ GO
 CREATE TABLE TR_UserList (
     [keyfield] INT IDENTITY(1,1) PRIMARY KEY,
     [username] NVARCHAR(50) NOT NULL,
-    [password] NVARCHAR(50) NOT NULL,
+    [password] NVARCHAR(100) NOT NULL,
     [Name] NVARCHAR(100) NULL,
     [Address] NVARCHAR(255) NULL,
     [Telephone] NVARCHAR(50) NULL,
