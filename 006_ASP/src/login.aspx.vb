@@ -21,11 +21,12 @@ Partial Class login
         Dim xdb As New DBFunc
 
         Dim refurl As String
-        If (Request.UrlReferrer IsNot Nothing AndAlso Request.UrlReferrer.ToString() <> Request.Url.AbsoluteUri.ToString()) Then
-            'Referred from an other page
+        If (Request.UrlReferrer IsNot Nothing AndAlso Request.UrlReferrer.ToString() <> Request.Url.AbsoluteUri.ToString() _
+            AndAlso Request.UrlReferrer.Authority = Request.Url.Authority) Then
+            'Referred from an other page of this site
             refurl = Request.UrlReferrer.ToString()
         Else
-            'Refressh from same page
+            'Refressh from same page, or referred from an outside site
             refurl = "~/Default.aspx"
         End If
 
