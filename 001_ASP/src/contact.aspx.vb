@@ -34,7 +34,12 @@ Partial Class contact
         objMail.Credentials = New System.Net.NetworkCredential(strUser, strPass)
 
         ' If sending throws, the redirect below never runs.
-        objMail.Send(objEmail)
+        Try
+            objMail.Send(objEmail)
+        Finally
+            objEmail.Dispose()
+            objMail.Dispose()
+        End Try
 
         strUrl = "~/default.aspx?page=message_sent&lang=" + strLanguage
         Response.Redirect(strUrl)

@@ -247,24 +247,26 @@ Partial Class admin_NavBar
         cmd.Parameters.AddWithValue("@lang", lang)
         cmd.Connection.Open()
         dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-        While dr.Read
+        Try
+            While dr.Read
 
-            Dim newItem As New OboutInc.TwoColorsMenu.Item
-            newItem.ID = dr("ItemID").ToString
-            newItem.InnerHtml = dr("InnerHTML").ToString
-            newItem.ParentID = dr("ParentID").ToString
-            newItem.Url = dr("URL").ToString
-            newItem.UrlTarget = dr("Target").ToString
+                Dim newItem As New OboutInc.TwoColorsMenu.Item
+                newItem.ID = dr("ItemID").ToString
+                newItem.InnerHtml = dr("InnerHTML").ToString
+                newItem.ParentID = dr("ParentID").ToString
+                newItem.Url = dr("URL").ToString
+                newItem.UrlTarget = dr("Target").ToString
 
-            ' Hidden rows are kept in the table but left out of the preview.
-            If dr("visible") = "1" Then
-                TwoColorsMenu1.Items.Add(newItem)
-            End If
+                ' Hidden rows are kept in the table but left out of the preview.
+                If dr("visible") = "1" Then
+                    TwoColorsMenu1.Items.Add(newItem)
+                End If
 
-        End While
+            End While
 
-
-        dr.Close()
+        Finally
+            dr.Close()
+        End Try
     End Sub
 
     Protected Sub MenuItemList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemList.SelectedIndexChanged

@@ -10,8 +10,7 @@ Partial Class admin_ProductEditor
         Dim DBF As New DBFunc  ' Local variable initialisation
         Dim SQLstring As String = ("INSERT INTO TR_Productlist" _
         & "(ProductDescription,Price,ProductName, Currency) VALUES (@ProductDescription,@Price,@ProductName,@Currency)")
-        Dim SQLcon As New SqlConnection(DBF.GetConnectionString)
-        Using SQLcmd As New SqlCommand(SQLstring, SQLcon)
+        Using SQLcon As New SqlConnection(DBF.GetConnectionString), SQLcmd As New SqlCommand(SQLstring, SQLcon)
             SQLcmd.Parameters.AddWithValue("@ProductDescription", Add_txt_ProductDescription.Text)
             SQLcmd.Parameters.AddWithValue("@Price", Add_txt_Price.Text)
             SQLcmd.Parameters.AddWithValue("@ProductName", Add_txt_ProductName.Text)
@@ -89,8 +88,7 @@ Partial Class admin_ProductEditor
         Dim SQLstring As String = ("UPDATE TR_ProductList " _
                                 & "SET ProductName = @ProductName, ProductDescription = @ProductDescription, Price = @Price, Currency = @Currency " _
                                 & "WHERE (ProductID = @ProductID)")
-        Dim SQLcon As New SqlConnection(DBF.GetConnectionString)
-        Using SQLcmd As New SqlCommand(SQLstring, SQLcon)
+        Using SQLcon As New SqlConnection(DBF.GetConnectionString), SQLcmd As New SqlCommand(SQLstring, SQLcon)
             SQLcmd.Parameters.AddWithValue("@ProductName", edit_ProductName.Text)
             SQLcmd.Parameters.AddWithValue("@ProductDescription", edit_ProductDescription.Text)
             SQLcmd.Parameters.AddWithValue("@Price", Edit_Price.Text)

@@ -138,17 +138,19 @@ Public Class client_editor
         ' CloseConnection makes dr.Close also close the connection opened above.
         dr = command.ExecuteReader(CommandBehavior.CloseConnection)
 
-        While dr.Read()
+        Try
+            While dr.Read()
 
-            DropDownListItem = New System.Web.UI.WebControls.ListItem
-            DropDownListItem.Text = dr.Item("page")
-            DropDownListItem.Value = dr.Item("page")
+                DropDownListItem = New System.Web.UI.WebControls.ListItem
+                DropDownListItem.Text = dr.Item("page")
+                DropDownListItem.Value = dr.Item("page")
 
-            DropDownList1.Items.Add(DropDownListItem)
+                DropDownList1.Items.Add(DropDownListItem)
 
-        End While
-
-        dr.Close()
+            End While
+        Finally
+            dr.Close()
+        End Try
 
     End Sub
 

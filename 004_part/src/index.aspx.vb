@@ -318,9 +318,12 @@ Partial Public Class index
                 addCmd.Parameters.AddWithValue("@company", Company.Text)
                 ' Insert into current entry of the DataSource.
                 Login_Conn.Open()
-                addCmd.ExecuteNonQuery()
-                ' Close the connection when done with it.
-                Login_Conn.Close()
+                Try
+                    addCmd.ExecuteNonQuery()
+                Finally
+                    ' Close the connection when done with it, also when the insert fails.
+                    Login_Conn.Close()
+                End Try
                 Add_Label_Success.Text = "User was added Successfully, please login by clicking the 'Login' button"
             Else
                 Add_Label_Success.Text = "Password Mismatch or username/email already exists, signup halted"
