@@ -20,6 +20,17 @@ Public Class PublicPageTests
     End Sub
 
     <Fact>
+    Public Sub WebHostedTemplateKeepsAccents()
+        File.WriteAllText(Path.Combine(Site.SiteDir, "hosted_template.htm"), "<html><head><title>T</title></head><body>Café <tem:content/></body></html>")
+        Site.AddPage("hosted", "Hosted", "Hosted text")
+        Site.Sql("UPDATE TR_Content_Table SET [template] = @p0 WHERE [page] = 'hosted'", Browser.SiteUrl & "/hosted_template.htm")
+        Dim b As New Browser
+        b.Get("/Default.aspx?page=hosted")
+        Check.Contains("<body>Café ", b.Html)
+        Check.Contains("Hosted text", b.Html)
+    End Sub
+
+    <Fact>
     Public Sub InvisiblePageIsUnavailable()
         Site.AddPage("hidden", "Hidden Page", "Hidden text", visible:="0")
         Dim b As New Browser

@@ -249,7 +249,7 @@ Public Class Template
 
         If path.ToLower.StartsWith("http://") Then
             Dim client As New WebClient
-            html_template = System.Text.Encoding.ASCII.GetString(client.DownloadData(_template_file))
+            html_template = System.Text.Encoding.UTF8.GetString(client.DownloadData(_template_file))
         ElseIf path.ToLower.EndsWith(".ascx") Then
             html_template = getASCXInnerHTML(_template_file)
         Else
@@ -273,10 +273,10 @@ Public Class Template
 
         Dim myUserControl As UserControl
         myUserControl = Page.LoadControl(path)
-        ' The control is added to this control's children before rendering it to a string.
+        ' The control is added to this control's children while it renders to a string, then removed.
         Me.Controls.Add(myUserControl)
         myUserControl.RenderControl(myHtmlTextWriter)
-        myUserControl.Controls.Remove(myUserControl)
+        Me.Controls.Remove(myUserControl)
         Return myStringWriter.ToString()
 
     End Function
