@@ -115,6 +115,9 @@ Public Class PublicPageTests
         Check.Contains("href=""sitemap.aspx?lang=en"">English</a>", b.Html)
         Check.Lacks("Hidden Page", b.Html)
         Check.Lacks("Members Area", b.Html)
+        Site.SignIn(b, "/login.aspx", Site.AdminName, Site.AdminPassword)
+        b.Get("/sitemap.aspx")
+        Check.Contains("href=""Default.aspx?page=members&lang=en"">Members Area</a>", b.Html)
     End Sub
 
     Private Function WaitForMail(ByVal expected As String) As String

@@ -136,8 +136,8 @@ Partial Class contact
             If rdr("visible") = "1" And strLocked = "0" Then
                 TwoColorsMenu1.Items.Add(item)
             End If
-            'Login - Only show if locked and loggged in
-            If Request.IsAuthenticated = True And strLocked = "1" Then
+            'Login - Only show if locked, visible and loggged in
+            If Request.IsAuthenticated = True And strLocked = "1" And rdr("visible") = "1" Then
                 TwoColorsMenu1.Items.Add(item)
             End If
         End While

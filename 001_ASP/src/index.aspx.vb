@@ -120,7 +120,7 @@ Partial Public Class index
                 TwoColorsMenu1.Items.Add(item)
             End If
 
-            If Request.IsAuthenticated = True And locked = "1" Then
+            If Request.IsAuthenticated = True And locked = "1" And rdrproducts("visible") = "1" Then
                 'add the menu item
                 TwoColorsMenu1.Items.Add(item)
             End If

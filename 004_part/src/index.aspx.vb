@@ -105,7 +105,7 @@ Partial Public Class index
             If r.Item("visible") = "1" And menu_locked = "0" Then
                 TwoColorsMenu1.Items.Add(item)
             End If
-            If Request.IsAuthenticated = True And menu_locked = "1" Then
+            If Request.IsAuthenticated = True And menu_locked = "1" And r.Item("visible") = "1" Then
                 TwoColorsMenu1.Items.Add(item)
             End If
 

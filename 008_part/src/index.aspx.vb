@@ -121,12 +121,12 @@ Public Class index
                 Label1.Text = Label1.Text & "<p><a href=""" & strContent & """>" & strpages & "</a></p>"
             End If
             'vis = registered only as this is a user function 
-            If Request.IsAuthenticated And strvis = "1" And reader("system") = "0" Then
+            If Request.IsAuthenticated And strvis = "1" And reader("visible") = "1" And reader("system") = "0" Then
                 'get strings
                 strpages = reader("Title").ToString
                 'build the link to the page
 
-                strContent = "~/Default.aspx?page=" & reader("page")
+                strContent = "Default.aspx?page=" & reader("page") & "&lang=" & System.Web.HttpUtility.UrlEncode(lang)
                 'apply the title and link to the controls for display on the browser
                 Label1.Text = Label1.Text & "<p><a href=""" & strContent & """>" & strpages & "</a></p>"
             End If
@@ -164,7 +164,7 @@ Public Class index
             If rss("visible") = "1" And strlocked = "0" Then
                 TwoColorsMenu1.Items.Add(menuItem)
             End If
-            If (Request.IsAuthenticated And strlocked = "1") Then
+            If (Request.IsAuthenticated And strlocked = "1" And rss("visible") = "1") Then
                 TwoColorsMenu1.Items.Add(menuItem)
             End If
 
