@@ -49,6 +49,8 @@ Partial Class install_Default
             Jalmera.Net.DatabaseUtility.ExecuteNonQuery(mSQLstring2)
         Catch ex As Exception
             Response.Write("Error Connecting to Database: " & ex.ToString)
+            Label1.Text = "The site was not installed."
+            HyperLink1.Visible = False
         End Try
     End Sub
 

@@ -139,7 +139,9 @@ Partial Class admin_UserManager
         "active = @active " & _
         "WHERE (keyfield = @keyfield)"
 
-        If Edit_Text_Password.Text = Edit_Text_Password2.Text Then
+        If Edit_List_Username.SelectedValue = "00empty" Then
+            Edit_Label_Success.Text = "User update cancelled, no user selected"
+        ElseIf Edit_Text_Password.Text = Edit_Text_Password2.Text Then
             Using dbconn As New SqlConnection(db.GetConnectionString)
                 Using cmd As New SqlCommand(sql, dbconn)
                     ' Left empty, the password stays as it is.
