@@ -67,11 +67,13 @@ namespace PelneVex.Web.UI.Design {
 			AboutForm aboutForm = new AboutForm();
 			// ShowDialog is modal, so the designer waits until the form closes.
 			aboutForm.ShowDialog();
+			aboutForm.Dispose();
 		}
 		
 		protected void OnAutoFormat(object sender, EventArgs e) {
 			AutoFormat autoFormat = new AutoFormat();
 			autoFormat.ShowDialog();
+			autoFormat.Dispose();
 		}
 
 	}

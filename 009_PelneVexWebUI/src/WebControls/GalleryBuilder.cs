@@ -317,6 +317,9 @@ namespace PelneVex.Web.UI.WebControls {
 							maxHeight = this.PhotoMaxSize;
 							maxWidth = (int)(maxHeight * imageAspect);
 						}
+						// The photo was opened for its size only.
+						if (bitmapSize != null)
+							bitmapSize.Dispose();
 
 						this.imgPhoto = new System.Web.UI.WebControls.Image();
 						this.imgPhoto.ID = "imgPhoto";
@@ -2265,21 +2268,40 @@ namespace PelneVex.Web.UI.WebControls {
 							// An existing thumbnail is reused as it is, so a replaced photo keeps
 							// its old thumbnail until ForceThumbnailRecreation is set.
 							if (this.ForceThumbnailRecreation || !File.Exists(folderPath + Path.DirectorySeparatorChar + thumbnailPath)) {
-								// Need to create a thumbnail
-								System.Drawing.Image photoImage = System.Drawing.Image.FromFile(folderPath + Path.DirectorySeparatorChar + file.Name);
+								// Need to create a thumbnail. The photo is drawn at its full size onto a 32 bpp
+								// bitmap; scaling happens only in GetThumbnailImage. The photo, the bitmap and the
+								// thumbnail are released also when drawing or saving fails.
+								using (System.Drawing.Image photoImage = System.Drawing.Image.FromFile(folderPath + Path.DirectorySeparatorChar + file.Name))
+								using (Bitmap bitImage = new Bitmap(photoImage.Width, photoImage.Height, PixelFormat.Format32bppRgb)) {
+									int maxWidth, maxHeight;
+									float imageAspect;
+									// Same sizing rule as the single-photo view, using
+									// ThumbnailMaxSize. A 1600 x 1200 photo at the default 100 in
+									// Height mode gives a 133 x 100 thumbnail.
+									if (this.ThumbnailMaxSizeAspect == MaxSizeAspect.Width) {
+										imageAspect = (float)photoImage.Height / (float)photoImage.Width;
+										maxWidth = this.ThumbnailMaxSize;
+										maxHeight = (int)(maxWidth * imageAspect);
+									}
+									else {
+										imageAspect = (float)photoImage.Width / (float)photoImage.Height;
+										maxHeight = this.ThumbnailMaxSize;
+										maxWidth = (int)(maxHeight * imageAspect);
+									}
 
-								// The photo is drawn at its full size onto a 32 bpp bitmap;
-								// scaling happens only in GetThumbnailImage.
-								Bitmap bitImage = new Bitmap(photoImage.Width, photoImage.Height, PixelFormat.Format32bppRgb);
-								int maxWidth, maxHeight;
-								float imageAspect;
-								// Same sizing rule as the single-photo view, using
-								// ThumbnailMaxSize. A 1600 x 1200 photo at the default 100 in
-								// Height mode gives a 133 x 100 thumbnail.
-								if (this.ThumbnailMaxSizeAspect == MaxSizeAspect.Width) {
-									imageAspect = (float)photoImage.Height / (float)photoImage.Width;
-									maxWidth = this.ThumbnailMaxSize;
-									maxHeight = (int)(maxWidth * imageAspect);
+									// Need to plot it onto the bitmap in order to work with GetThumbnailImage
+									Graphics thumbnail = Graphics.FromImage(bitImage);
+									thumbnail.DrawImage(photoImage, 0, 0, photoImage.Width, photoImage.Height);
+									thumbnail.Dispose();
+
+									// Here's the call that does the real work
+									using (System.Drawing.Image plottedImage = bitImage.GetThumbnailImage(maxWidth, maxHeight, null, IntPtr.Zero)) {
+										// Release the Image from memory
+										photoImage.Dispose();
+
+										// Save the thumbnail to the new location
+										plottedImage.Save(folderPath + Path.DirectorySeparatorChar + thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg);
+									}
 								}
 								else {
 									imageAspect = (float)photoImage.Width / (float)photoImage.Height;
