@@ -32,15 +32,18 @@ Public Class GalleryTests
 
     <Fact>
     Public Sub NextPageLeadsToThirdPhoto()
-        Site.Sql("UPDATE TR_Config SET [ConfigValue] = '2' WHERE [ConfigKey] = 'Gallery_MaxThumbs'")
+        Site.Sql("UPDATE TR_Config SET [ConfigValue] = '1' WHERE [ConfigKey] = 'Gallery_MaxThumbs'")
         Try
             Dim b As New Browser
             b.Get("/gallery.aspx?gallery=holiday")
-            Dim first As List(Of String) = Thumbnails(b.Html)
-            Check.IsTrue(first.Count = 2, "first page: " & String.Join(", ", first))
-            b.PostBack("GalleryBuilder1$lnkNextPage")
-            Dim second As List(Of String) = Thumbnails(b.Html)
-            Check.IsTrue(second.Count = 1 AndAlso Not first.Contains(second(0)), "second page: " & String.Join(", ", second))
+            Dim seen As List(Of String) = Thumbnails(b.Html)
+            Check.IsTrue(seen.Count = 1, "first page: " & String.Join(", ", seen))
+            For pageNumber As Integer = 2 To 3
+                b.PostBack("GalleryBuilder1$lnkNextPage")
+                Dim shown As List(Of String) = Thumbnails(b.Html)
+                Check.IsTrue(shown.Count = 1 AndAlso Not seen.Contains(shown(0)), "page " & pageNumber & ": " & String.Join(", ", shown))
+                seen.Add(shown(0))
+            Next
         Finally
             Site.Sql("UPDATE TR_Config SET [ConfigValue] = '12' WHERE [ConfigKey] = 'Gallery_MaxThumbs'")
         End Try
@@ -64,6 +67,15 @@ Public Class GalleryTests
         Check.Contains(">Previous</a>", b.Html)
         b.PostBack("GalleryBuilder1$lnkBack")
         Check.IsTrue(Thumbnails(b.Html).Count = 3, "the return link did not lead back to the thumbnails")
+    End Sub
+
+    <Fact>
+    Public Sub DataBindRaisesDataBinding()
+        Dim gallery As New PelneVex.Web.UI.WebControls.GalleryBuilder
+        Dim raised As Boolean = False
+        AddHandler gallery.DataBinding, Sub() raised = True
+        gallery.DataBind()
+        Check.IsTrue(raised, "DataBinding was not raised")
     End Sub
 
     <Fact>

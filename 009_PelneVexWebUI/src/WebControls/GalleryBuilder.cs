@@ -2263,7 +2263,7 @@ namespace PelneVex.Web.UI.WebControls {
 							iFile.PhotoFileName = file.Name;
 							iFile.ThumbnailFileName = "tn_" + file.Name;
 							iFile.FileSize = file.Length;
-							iFile.FileDate = file.LastAccessTime;
+							iFile.FileDate = file.LastWriteTime;
 
 							// An existing thumbnail is reused as it is, so a replaced photo keeps
 							// its old thumbnail until ForceThumbnailRecreation is set.
@@ -2303,25 +2303,6 @@ namespace PelneVex.Web.UI.WebControls {
 										plottedImage.Save(folderPath + Path.DirectorySeparatorChar + thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg);
 									}
 								}
-								else {
-									imageAspect = (float)photoImage.Width / (float)photoImage.Height;
-									maxHeight = this.ThumbnailMaxSize;
-									maxWidth = (int)(maxHeight * imageAspect);
-								}
-
-								// Need to plot it onto the bitmap in order to work with GetThumbnailImage
-								Graphics thumbnail = Graphics.FromImage(bitImage);
-								thumbnail.DrawImage(photoImage, 0, 0, photoImage.Width, photoImage.Height);
-								thumbnail.Dispose();
-
-								// Here's the call that does the real work
-								System.Drawing.Image plottedImage = bitImage.GetThumbnailImage(maxWidth, maxHeight, null, IntPtr.Zero);
-
-								// Release the Image from memory
-								photoImage.Dispose();
-
-								// Save the thumbnail to the new location
-								plottedImage.Save(folderPath + Path.DirectorySeparatorChar + thumbnailPath, System.Drawing.Imaging.ImageFormat.Jpeg);
 							}
 
 							returnImages.Add(iFile);
@@ -2349,6 +2330,9 @@ namespace PelneVex.Web.UI.WebControls {
 		protected void GetFolders() {
 			this.o_FolderList.Clear();
 			DirectoryInfo dir = new DirectoryInfo(this.CurrentPath);
+			// A missing folder has no subfolders, as GetImagesForFolder gives it no photos.
+			if (!dir.Exists)
+				return;
 			DirectoryInfo[] folders = dir.GetDirectories();
 			foreach (DirectoryInfo item in folders)
 				// Don't consider folders that begin with an underscore
@@ -2415,6 +2399,7 @@ namespace PelneVex.Web.UI.WebControls {
 		/// folders render.
 		/// </summary>
 		protected override void OnDataBinding(EventArgs e) {
+			base.OnDataBinding(e);
 			this.o_ImageList.Clear();
 			this.o_FolderList.Clear();
 
@@ -2477,9 +2462,11 @@ namespace PelneVex.Web.UI.WebControls {
 
 		protected void ThumbnailPaging_Command(object sender, CommandEventArgs e) {
 			if (e.CommandName == "next") {
+				// Next never goes beyond the last page, counted as RenderThumbnails counts it.
+				int pageCount = (int)((float)this.o_ImageList.Count / (float)this.MaxThumbnailsPerPage + 0.99);
 				this.CurrentThumbnailPage += 1;
-				if (this.CurrentThumbnailPage > this.MaxThumbnailsPerPage)
-					this.CurrentThumbnailPage = this.MaxThumbnailsPerPage;
+				if (this.CurrentThumbnailPage > pageCount)
+					this.CurrentThumbnailPage = pageCount;
 			}
 			else {
 				// Previous never goes below page 1.
@@ -2563,6 +2550,8 @@ namespace PelneVex.Web.UI.WebControls {
 				this.DisplayMode = GalleryDisplayMode.ThumbnailReview;
 				this.o_PathStack.Clear();
 				this.o_UrlStack.Clear();
+				this.o_FolderStack.Clear();
+				this.CurrentThumbnailPage = 1;
 				this.GetFolders();
 				this.GetPhotos();
 				this.ChildControlsCreated = false;
