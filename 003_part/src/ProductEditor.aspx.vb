@@ -58,8 +58,8 @@ Partial Class admin_ProductEditor
         'adding a default value to the list
         ProdNameItem = New ListItem
         ProdNameItem.Text = "-- Select below --"
-        ' This value is also checked by the client-side validation and by the selection handler,
-        ' so it must not be changed alone.
+        ' This value is also checked by the selection handler and by the update, so it must not be
+        ' changed alone.
         ProdNameItem.Value = "00empty"
         'This is going to be used for JS validation
         Product_list.Items.Add(ProdNameItem)
@@ -85,6 +85,10 @@ Partial Class admin_ProductEditor
 
     Protected Sub edit_Submit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles edit_Submit.Click
         Dim DBF As New DBFunc
+        If Product_list.SelectedValue = "00empty" Then
+            edit_success.Text = "Product update cancelled, no product selected"
+            Exit Sub
+        End If
         Dim SQLstring As String = ("UPDATE TR_ProductList " _
                                 & "SET ProductName = @ProductName, ProductDescription = @ProductDescription, Price = @Price, Currency = @Currency " _
                                 & "WHERE (ProductID = @ProductID)")
