@@ -48,7 +48,7 @@ Public Class AdminTests
         Check.Contains("PayPal settings were updated successfully", Admin.Html)
         Admin.PostBack("LinkButton2")
         Check.Contains("value=""#336699""", Admin.Html)
-        Admin.Click("btnNavBar_Update", "txtNavBar_ForegroundColour", "#224466")
+        Admin.Click("btnNavBar_Update", "txtNavBar_BackgroundColour", "#224466")
         Admin.PostBack("LinkButton4")
         Check.Contains("value=""Next Page""", Admin.Html)
         Admin.Click("Gallery_Update_Button", "Gallery_Text_MaxThumbAcross", "3")

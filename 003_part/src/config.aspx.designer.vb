@@ -199,13 +199,13 @@ Partial Public Class admin_config
     Protected WithEvents chkNavBar_Active As Global.System.Web.UI.WebControls.CheckBox
 
     '''<summary>
-    '''txtNavBar_ForegroundColour control.
+    '''txtNavBar_BackgroundColour control.
     '''</summary>
     '''<remarks>
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents txtNavBar_ForegroundColour As Global.System.Web.UI.WebControls.TextBox
+    Protected WithEvents txtNavBar_BackgroundColour As Global.System.Web.UI.WebControls.TextBox
 
     '''<summary>
     '''txtNavBar_FontColour control.

@@ -57,24 +57,17 @@ Partial Class admin_config
         Me.lblNavBar_Success.Text = ""
         Dim DBClass As New DBFunc
 
-        Dim get_bg As String
-        Dim get_menustr As String
         If DBClass.GetConfig("NavBar_Active") = "1" Then
             Me.chkNavBar_Active.Checked = True
         Else
             Me.chkNavBar_Active.Checked = False
         End If
 
-        ' This box is named for the foreground but is loaded from and saved to Navbar_bg_Colour.
         ' Key spellings vary in case (Navbar_ vs NavBar_), so keep them identical to those in
         ' btnNavBar_Update_Click.
-        get_bg = DBClass.GetConfig("Navbar_bg_Colour")
+        Me.txtNavBar_BackgroundColour.Text = DBClass.GetConfig("Navbar_bg_Colour")
 
-        Me.txtNavBar_ForegroundColour.Text = get_bg
-
-        get_menustr = DBClass.GetConfig("NavBar_font_Colour")
-
-        Me.txtNavBar_FontColour.Text = get_menustr
+        Me.txtNavBar_FontColour.Text = DBClass.GetConfig("NavBar_font_Colour")
 
         Me.txtNavBar_Font.Text = DBClass.GetConfig("NavBar_Font")
         Me.txtNavBar_ParentFont.Text = DBClass.GetConfig("NavBar_ParentFont")
@@ -153,7 +146,7 @@ Partial Class admin_config
 
         End If
 
-        DBClass.SetConfig("Navbar_bg_Colour", Me.txtNavBar_ForegroundColour.Text)
+        DBClass.SetConfig("Navbar_bg_Colour", Me.txtNavBar_BackgroundColour.Text)
         DBClass.SetConfig("NavBar_font_Colour", Me.txtNavBar_FontColour.Text)
 
         If Me.rbtnNavBar_Vertical.Checked Then

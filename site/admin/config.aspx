@@ -37,7 +37,7 @@
             <asp:Label ID="lblNavBar_Success" runat="server"></asp:Label>
             <table>
                 <tr><td>Active:</td><td><asp:CheckBox ID="chkNavBar_Active" runat="server" /></td></tr>
-                <tr><td>Background colour:</td><td><asp:TextBox ID="txtNavBar_ForegroundColour" runat="server"></asp:TextBox></td></tr>
+                <tr><td>Background colour:</td><td><asp:TextBox ID="txtNavBar_BackgroundColour" runat="server"></asp:TextBox></td></tr>
                 <tr><td>Font colour:</td><td><asp:TextBox ID="txtNavBar_FontColour" runat="server"></asp:TextBox></td></tr>
                 <tr><td>Orientation:</td><td>
                     <asp:RadioButton ID="rbtnNavBar_Vertical" runat="server" GroupName="Orientation" Text="Vertical" />
