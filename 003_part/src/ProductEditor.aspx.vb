@@ -31,7 +31,7 @@ Partial Class admin_ProductEditor
         'i don't want to display success on the same page that is loaded when the user click on addproduct
     End Sub
 
-    Protected Sub DropDownList1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Product_list.SelectedIndexChanged
+    Protected Sub Product_list_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Product_list.SelectedIndexChanged
         Dim DBF As New DBFunc  ' Local variable initialisation
         ' "00empty" is the value of the placeholder item built in btn_EditProduct_Click; both must
         ' stay the same string.

@@ -289,7 +289,7 @@ Partial Public Class index
         Dim strQuery As String
         Dim strQueryAdd As String
         Dim Login_Conn As SqlConnection
-        Dim valid_user As Boolean
+        Dim user_exists As Boolean
         Dim r As SqlDataReader
         'Check if the user already exists
         Jalmera.Net.DatabaseUtility.Connection = New SqlConnection(u_db.GetConnectionString)
@@ -298,12 +298,12 @@ Partial Public Class index
         r = Jalmera.Net.DatabaseUtility.ExecuteReader(strQuery)
         While r.Read
             If Username.Text = r.Item("username") Or Email.Text = r.Item("email") Then
-                valid_user = True
+                user_exists = True
             End If
         End While
         r.Close()
         If Pass1.Text = Pass2.Text Then
-            If valid_user = False Then
+            If user_exists = False Then
 
                 strQueryAdd = "INSERT INTO TR_UserList(username, password, Name, Address, Telephone, Email, Company) VALUES (@username, @password, @name, @address, @telephone, @email, @company)"
                 ' Open a connection to the SQL Server database.

@@ -91,7 +91,7 @@ Public Class index
 
     Public Sub BuildSiteMap(ByVal lang As String)
         DatabaseUtility.Connection = New SqlConnection(db.GetConnectionString)
-        Dim strSql, titles, strpages, strvis, strContent As String
+        Dim strSql, titles, strpages, strlocked, strContent As String
         Dim reader, langReader As SqlDataReader
         Dim strLangSql As String = "SELECT * FROM TR_Language_List"
         langReader = Jalmera.Net.DatabaseUtility.ExecuteReader(strLangSql)
@@ -109,8 +109,8 @@ Public Class index
         reader = Jalmera.Net.DatabaseUtility.ExecuteReader(strSql)
 
         While reader.Read
-            strvis = reader("locked").ToString
-            If reader("visible") = "1" And strvis = "0" And reader("system") = "0" Then
+            strlocked = reader("locked").ToString
+            If reader("visible") = "1" And strlocked = "0" And reader("system") = "0" Then
 
                 'get strings
                 strpages = reader("Title").ToString
@@ -120,8 +120,8 @@ Public Class index
                 'apply the title and link to the controls for display on the browser
                 Label1.Text = Label1.Text & "<p><a href=""" & strContent & """>" & strpages & "</a></p>"
             End If
-            'vis = registered only as this is a user function 
-            If Request.IsAuthenticated And strvis = "1" And reader("visible") = "1" And reader("system") = "0" Then
+            'locked = registered only as this is a user function 
+            If Request.IsAuthenticated And strlocked = "1" And reader("visible") = "1" And reader("system") = "0" Then
                 'get strings
                 strpages = reader("Title").ToString
                 'build the link to the page
