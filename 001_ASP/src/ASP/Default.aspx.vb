@@ -104,7 +104,7 @@ Public Class default_aspx
     Private Function __BuildControlTemplate1() As Global.Jalmera.Net.Template
         Dim ctrl As New Global.Jalmera.Net.Template()
         Template1 = ctrl
-        CType(ctrl, Control).ID = "Template1"
+        ctrl.ID = "Template1"
         ' The template file is resolved app-relative, so the page can move folders without
         ' changing this path.
         ctrl.path = "~/content_template.htm"
@@ -241,7 +241,7 @@ Public Class default_aspx
     Private Function __BuildControlTwoColorsMenu1() As Global.OboutInc.TwoColorsMenu.TwoColorsMenu
         Dim ctrl As New Global.OboutInc.TwoColorsMenu.TwoColorsMenu()
         TwoColorsMenu1 = ctrl
-        CType(ctrl, Control).ID = "TwoColorsMenu1"
+        ctrl.ID = "TwoColorsMenu1"
         Return ctrl
     End Function
 

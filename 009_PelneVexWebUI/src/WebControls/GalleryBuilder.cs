@@ -2353,7 +2353,7 @@ namespace PelneVex.Web.UI.WebControls {
 		protected void NavigateUpOneFolder() {
 			this.CurrentPath = (string)this.o_PathStack.Pop();
 			this.CurrentUrl = (string)this.o_UrlStack.Pop();
-			string strOldFolder = (string)this.o_FolderStack.Pop();
+			this.o_FolderStack.Pop();
 
 			this.GetFolders();
 			this.GetPhotos();
