@@ -1,4 +1,4 @@
-''' <summary>Jobs 7 and 8: sign in and sign up.</summary>
+''' <summary>Sign in and sign up.</summary>
 Public Class AccountTests
 
     <Fact>

@@ -1,4 +1,4 @@
-''' <summary>Jobs 11-16: the administration pages, signed in as the installed administrator.</summary>
+''' <summary>The administration pages, signed in as the installed administrator.</summary>
 Public Class AdminTests
 
     Private ReadOnly Admin As New Browser

@@ -4,8 +4,9 @@ Imports System.Reflection
 Imports System.Runtime.Serialization
 
 ''' <summary>
-''' Jobs 17 and 18 at design time. Mono's ControlDesigner constructor is unimplemented, so the
-''' designers are made as examples/DesignHost makes them.
+''' The designers of the template control and of GalleryBuilder at design time. Mono's
+''' ControlDesigner constructor is unimplemented, so the designers are made as
+''' examples/DesignHost makes them.
 ''' </summary>
 Public Class DesignTimeTests
 

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports System.IO
 
-''' <summary>Job 6: the photo gallery, on three photos that the test makes.</summary>
+''' <summary>The photo gallery, on three photos that the test makes.</summary>
 Public Class GalleryTests
 
     Public Sub New()

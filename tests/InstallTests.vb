@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Job 10: the install wizard. Runs first: every other test uses what it installs.</summary>
+''' <summary>The install wizard. Runs first: every other test uses what it installs.</summary>
 Public Class InstallTests
 
     <Fact>

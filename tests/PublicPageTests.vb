@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Jobs 1-5 and 9: content pages, PayPal buttons, search, contact, subscribe, site map.</summary>
+''' <summary>Content pages, PayPal buttons, search, contact, subscribe, site map.</summary>
 Public Class PublicPageTests
 
     <Fact>
