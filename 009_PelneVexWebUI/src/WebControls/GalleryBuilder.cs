@@ -286,8 +286,8 @@ namespace PelneVex.Web.UI.WebControls {
 					break;
 
 				case GalleryDisplayMode.SinglePhoto:
-					// IsPlainFileName keeps the name to a single segment, so CurrentPath, a separator and the
-					// name stay inside the current folder. Without an HttpContext, as in the
+					// IsPlainFileName keeps the name to a single segment, so CurrentPath, a separator
+					// and the name stay inside the current folder. Without an HttpContext, as in the
 					// designer, no file is opened and a fixed 100 x 75 size is used.
 					if ((this.PhotoFileName != "" && IsPlainFileName(this.PhotoFileName)) || Context == null) {
 						System.Drawing.Image bitmapSize = null;
@@ -2268,9 +2268,10 @@ namespace PelneVex.Web.UI.WebControls {
 							// An existing thumbnail is reused as it is, so a replaced photo keeps
 							// its old thumbnail until ForceThumbnailRecreation is set.
 							if (this.ForceThumbnailRecreation || !File.Exists(folderPath + Path.DirectorySeparatorChar + thumbnailPath)) {
-								// Need to create a thumbnail. The photo is drawn at its full size onto a 32 bpp
-								// bitmap; scaling happens only in GetThumbnailImage. The photo, the bitmap and the
-								// thumbnail are released also when drawing or saving fails.
+								// Need to create a thumbnail. The photo is drawn at its full size
+								// onto a 32 bpp bitmap; scaling happens only in GetThumbnailImage.
+								// The photo, the bitmap and the thumbnail are released also when
+								// drawing or saving fails.
 								using (System.Drawing.Image photoImage = System.Drawing.Image.FromFile(folderPath + Path.DirectorySeparatorChar + file.Name))
 								using (Bitmap bitImage = new Bitmap(photoImage.Width, photoImage.Height, PixelFormat.Format32bppRgb)) {
 									int maxWidth, maxHeight;
